@@ -1,0 +1,49 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents MainMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents FlashMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents CompassTimer As System.Windows.Forms.Timer
+    Friend WithEvents ShakeTimer As System.Windows.Forms.Timer
+    Friend WithEvents SystemIdleTimer As System.Windows.Forms.Timer
+    Friend WithEvents GPSTimer As System.Windows.Forms.Timer
+    Friend WithEvents LevelTimer As System.Windows.Forms.Timer
+    Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
+    Friend WithEvents Page2 As System.Windows.Forms.Panel
+    Friend WithEvents WPLon As System.Windows.Forms.TextBox
+    Friend WithEvents WPLat As System.Windows.Forms.TextBox
+    Friend WithEvents Page1 As System.Windows.Forms.Panel
+    Friend WithEvents LongTXT As System.Windows.Forms.Label
+    Friend WithEvents LatTXT As System.Windows.Forms.Label
+    Friend WithEvents DegreeTXT As System.Windows.Forms.Label
+    Friend WithEvents Compass As System.Windows.Forms.PictureBox
+    Friend WithEvents BackGround As System.Windows.Forms.PictureBox
+    Friend WithEvents CalibrationPic As System.Windows.Forms.PictureBox
+    Friend WithEvents DTW As System.Windows.Forms.Label
+    Friend WithEvents MetalDetectorTimer As System.Windows.Forms.Timer
+    Friend WithEvents RecalibratePic As System.Windows.Forms.PictureBox
+    Friend WithEvents Page4 As System.Windows.Forms.Panel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Page5 As System.Windows.Forms.Panel
+    Friend WithEvents DetectorBack As System.Windows.Forms.PictureBox
+    Friend WithEvents SetWP_Button As System.Windows.Forms.PictureBox
+    Friend WithEvents DeleteWP_Button As System.Windows.Forms.PictureBox
+    Friend WithEvents Detector_Button As System.Windows.Forms.PictureBox
+    Friend WithEvents DetectorBar As System.Windows.Forms.PictureBox
+    Friend WithEvents MinimizeTimer As System.Windows.Forms.Timer
+    Friend WithEvents ClosingTimer As System.Windows.Forms.Timer
+    Friend WithEvents ShakeProgress As System.Windows.Forms.ProgressBar
+    Friend WithEvents Page3 As System.Windows.Forms.Panel
+    Friend WithEvents BubbleVert As System.Windows.Forms.PictureBox
+    Friend WithEvents Horiz2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Horiz1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Vert2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Vert1 As System.Windows.Forms.PictureBox
+    Friend WithEvents BubbleHoriz As System.Windows.Forms.PictureBox
+    Friend WithEvents LevelBack As System.Windows.Forms.PictureBox
+    Friend WithEvents Page2Background As System.Windows.Forms.PictureBox
+    Friend WithEvents PrecisionTXT As System.Windows.Forms.Label
+    Friend WithEvents SatsTXT As System.Windows.Forms.Label
+End Class
