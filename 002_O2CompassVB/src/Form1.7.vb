@@ -38,6 +38,7 @@ Partial Public Class Form1
         [ON] = 1
         BLINK = 2
     End Enum
+    <System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Sequential)>
     Public Class NotifyLedSettingsInfo
         Public LedNum As UInteger
         Public OffOnBlink As UInteger
@@ -47,6 +48,7 @@ Partial Public Class Form1
         Public MetaCycleOn As Integer
         Public MetaCycleOff As Integer
     End Class
+    <System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Sequential)>
     Public Class NotifyLedCountInfo
         Public cLeds As Integer
     End Class

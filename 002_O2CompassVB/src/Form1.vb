@@ -103,28 +103,6 @@ Partial Public Class Form1
     Const NLED_COUNT_INFO_ID As Integer = 0
     Const NLED_SETTINGS_INFO_ID As Integer = 2
 
-    ''' <summary>
-    ''' Fields are 32-bit and in native order; reordering or resizing them changes what the driver
-    ''' reads.
-    ''' </summary>
-    Public Structure NotifyLedCountInfo
-        Dim uiType As UInt32
-        Dim uiLedNum As UInt32
-    End Structure
-
-    ''' <summary>
-    ''' Field order and 32-bit widths make up the native layout passed to NLedSetDevice, so keep
-    ''' both fixed.
-    ''' </summary>
-    Public Structure NotifyLedSettingsInfo
-        Dim uiTotalTime As UInt32
-        Dim uiNotifyStatus As UInt32
-        Dim uiOnTime As UInt32
-        Dim uiOffTime As UInt32
-        Dim uiMetaCycleOn As UInt32
-        Dim uiMetaCycleOff As UInt32
-    End Structure
-
     Declare Function NLedGetDeviceInfo Lib "coredll.dll" (ByVal nID As UInt32, ByVal pOutput As NotifyLedCountInfo) As Boolean
     Declare Function NLedSetDevice Lib "coredll.dll" (ByVal nID As UInt32, ByVal pOutput As NotifyLedSettingsInfo) As Boolean
 
@@ -144,7 +122,6 @@ Partial Public Class Form1
     ''' </summary>
     Private Declare Function SmiCameraFlashTurnOff Lib "SamsungMobilesdk_2.dll" Alias "SmiCameraFlashTurnOff" () As UInt32
     Private Declare Function SmiCameraFlashTurnOn Lib "SamsungMobilesdk_2.dll" Alias "SmiCameraFlashTurnOn" () As UInt32
-    Private Declare Function Smi3DOrientationGetPosition Lib "SamsungMobilesdk_2.dll" Alias "Smi3DOrientationGetPosition" (ByRef pos As Smi3DOrientationPosition) As UInt32
 
     ''' <summary>
     ''' Each call restarts the system idle countdown, so it only keeps the device awake when called
@@ -173,20 +150,6 @@ Partial Public Class Form1
       (ByVal pvDevice As String, _
        ByVal dwDeviceFlags As Integer, _
        ByVal DeviceState As DevicePowerState) As Integer
-
-    ''' <summary>
-    ''' Numbering follows the Windows CE device power states, where D0 is full power and D4 is
-    ''' lowest.
-    ''' </summary>
-    Public Enum DevicePowerState
-        D0_MaximumPower = 0
-        D1_UseCase1 = 1
-        D2_UseCase2 = 2
-        D3_UseCase3 = 3
-        D4_MinimumPower = 4
-        DX_MaximumPower = 5
-        POWER_FORCE = &H1000
-    End Enum
 
 #End Region
 
