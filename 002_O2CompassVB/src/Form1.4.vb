@@ -47,7 +47,7 @@ Partial Public Class Form1
         Else
             ' Exit is ignored while FlashRun is True.
             If FlashRun = False Then
-                ExitPic.Image = New Bitmap(CurrentFolder & "\Images\ClosingPic.jpg")
+                ExitPic.Image = New Bitmap(CurrentFolder & "/Images/ClosingPic.jpg")
                 SaveConfig()
                 ExitPic.Visible = True
                 ExitPic.BringToFront()
@@ -90,7 +90,7 @@ Partial Public Class Form1
                 ' Integer division picks the image file: heading 90 loads 135.jpg and heading 0
                 ' loads 180.jpg, so the skin folder needs an image for every result reached.
                 imgName = (360 - position.Heading) \ 2
-                Dim CompassImage As New Bitmap(CurrentFolder & "\Compass\" & CompassDir & "\" & imgName & ".jpg")
+                Dim CompassImage As New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/" & imgName & ".jpg")
                 Compass.Image = CompassImage
 
                 Heading = position.Heading
@@ -159,7 +159,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub SaveConfig()
         ' FileMode.Create overwrites any existing config.ini.
-        Dim Writer As New IO.FileStream(CurrentFolder & "\config.ini", IO.FileMode.Create, IO.FileAccess.Write)
+        Dim Writer As New IO.FileStream(CurrentFolder & "/config.ini", IO.FileMode.Create, IO.FileAccess.Write)
         Dim StrWriter As New StreamWriter(Writer)
         StrWriter.Write(SAVEWPCHECK.ToString + ControlChars.CrLf)
         StrWriter.Write(SETWPCHECK.ToString + ControlChars.CrLf)

@@ -19,7 +19,7 @@ Partial Public Class Form1
         Try
 
             ' Read stream
-            Dim ConfigFile As New FileStream(CurrentFolder + "\config.ini", FileMode.Open, FileAccess.Read)
+            Dim ConfigFile As New FileStream(CurrentFolder + "/config.ini", FileMode.Open, FileAccess.Read)
             Dim TempForReadingConfig As New StreamReader(ConfigFile)
 
             ' Read config. data
@@ -190,7 +190,7 @@ Partial Public Class Form1
                 WP.Longitude = Val(WPLon.Text)
 
                 DeleteWP_Button.Enabled = True
-                DeleteWP_Button.Image = New Bitmap(CurrentFolder + "\Images\Buttons\delwaypoint_up.jpg")
+                DeleteWP_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/delwaypoint_up.jpg")
 
             ElseIf SETWPCHECK = True And DecSexa = True And LatDeg.Text <> "" And LatMin.Text <> "" And LatSec.Text <> "" And
                 LonDeg.Text <> "" And LonMin.Text <> "" And LonSec.Text <> "" Then
@@ -200,21 +200,21 @@ Partial Public Class Form1
                 ' Fields are joined with single spaces, for example "51 30 15", before conversion.
                 WP.Longitude = Sexagesimal2Decimal(LonDeg.Text + " " + LonMin.Text + " " + LonSec.Text)
 
-                DeleteWP_Button.Image = New Bitmap(CurrentFolder + "\Images\Buttons\delwaypoint_up.jpg")
+                DeleteWP_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/delwaypoint_up.jpg")
                 DeleteWP_Button.Enabled = True
 
             End If
 
             ' Check buttons
-            If SAVEWPCHECK = True Then SaveWP.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
+            If SAVEWPCHECK = True Then SaveWP.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
             ' Only True flags change the image. The rest keep the Unchecked image set in
             ' PagesInitialization, so that must run first.
-            If SETWPCHECK = True Then SetWP.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
-            If NAUTICALCHECK = True Then NAUTICAL.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
-            If KMCHECK = True Then KM.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
-            If MILESCHECK = True Then MILES.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
-            If DecSexa = True Then DecimalSexa.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
-            If GPSWork = True Then GPSonoff.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
+            If SETWPCHECK = True Then SetWP.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
+            If NAUTICALCHECK = True Then NAUTICAL.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
+            If KMCHECK = True Then KM.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
+            If MILESCHECK = True Then MILES.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
+            If DecSexa = True Then DecimalSexa.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
+            If GPSWork = True Then GPSonoff.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
 
             'Close file
             TempForReadingConfig.Close()
@@ -223,7 +223,7 @@ Partial Public Class Form1
         Catch
 
             ' If we got error, we're going to just write default values for startup.
-            DeleteWP_Button.Image = New Bitmap(CurrentFolder + "\Images\Buttons\delwaypoint_disable.jpg")
+            DeleteWP_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/delwaypoint_disable.jpg")
             ' Any exception lands here, including one partway through the file. Values read before
             ' the failure keep what was read, and only these are reset. These loops make a single
             ' pass, so a list without "Original" stays unselected.
@@ -232,9 +232,9 @@ Partial Public Class Form1
                 If CompassSkin.Items(I) = CompassDir Then CompassSkin.SelectedIndex = I
             Next
             KMCHECK = True
-            KM.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
+            KM.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
             GPSWork = True
-            GPSonoff.Image = New Bitmap(CurrentFolder + "\Images\Checked.jpg")
+            GPSonoff.Image = New Bitmap(CurrentFolder + "/Images/Checked.jpg")
             For I As Integer = 0 To LevelBacks.Items.Count - 1
                 If LevelBacks.Items(I) = "Original" Then LevelBacks.SelectedIndex = I
             Next
@@ -268,10 +268,10 @@ Partial Public Class Form1
     Private Sub PagesInitialization()
 
         ' Setting pages
-        CalibrationPic.Image = New Bitmap(CurrentFolder + "\Images\Calibration.jpg")
+        CalibrationPic.Image = New Bitmap(CurrentFolder + "/Images/Calibration.jpg")
         CalibrationPic.SizeMode = PictureBoxSizeMode.CenterImage
         CalibrationPic.Dock = DockStyle.Fill
-        RecalibratePic.Image = New Bitmap(CurrentFolder + "\Images\Recalibration.jpg")
+        RecalibratePic.Image = New Bitmap(CurrentFolder + "/Images/Recalibration.jpg")
         RecalibratePic.SizeMode = PictureBoxSizeMode.CenterImage
         RecalibratePic.Dock = DockStyle.Fill
         DetectorBack.SizeMode = PictureBoxSizeMode.CenterImage
@@ -315,32 +315,32 @@ Partial Public Class Form1
         SaveWP.Top = 525
         SaveWP.Width = 60
         SaveWP.Height = 60
-        SaveWP.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
+        SaveWP.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
         SetWP.Top = 615
         SetWP.Width = 60
         SetWP.Height = 60
-        SetWP.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
-        KM.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
+        SetWP.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
+        KM.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
         KM.Left = 410
         KM.Top = 60
         KM.Width = 60
         KM.Height = 60
-        MILES.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
+        MILES.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
         MILES.Left = 410
         MILES.Top = 130
         MILES.Width = 60
         MILES.Height = 60
-        NAUTICAL.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
+        NAUTICAL.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
         NAUTICAL.Left = 410
         NAUTICAL.Top = 200
         NAUTICAL.Width = 60
         NAUTICAL.Height = 60
-        DecimalSexa.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
+        DecimalSexa.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
         DecimalSexa.Left = 410
         DecimalSexa.Top = 270
         DecimalSexa.Width = 60
         DecimalSexa.Height = 60
-        GPSonoff.Image = New Bitmap(CurrentFolder + "\Images\Unchecked.jpg")
+        GPSonoff.Image = New Bitmap(CurrentFolder + "/Images/Unchecked.jpg")
         GPSonoff.Left = 410
         GPSonoff.Top = 340
         GPSonoff.Width = 60
@@ -358,7 +358,7 @@ Partial Public Class Form1
         Dim WaypointDir As DirectoryInfo
         Dim DirInfo() As FileInfo
         Dim file As FileInfo
-        WaypointDir = New DirectoryInfo(CurrentFolder + "\Backgrounds\Waypoint")
+        WaypointDir = New DirectoryInfo(CurrentFolder + "/Backgrounds/Waypoint")
         DirInfo = WaypointDir.GetFiles("*.jpg")
         For Each file In DirInfo
             ' The name is cut at the first dot, so "Forest.night.jpg" lists as "Forest". This text
@@ -368,7 +368,7 @@ Partial Public Class Form1
         Dim OptionsDir As DirectoryInfo
         Dim OptionsDirInfo() As FileInfo
         Dim OptionsFile As FileInfo
-        OptionsDir = New DirectoryInfo(CurrentFolder + "\Backgrounds\Options")
+        OptionsDir = New DirectoryInfo(CurrentFolder + "/Backgrounds/Options")
         OptionsDirInfo = OptionsDir.GetFiles("*.jpg")
         For Each OptionsFile In OptionsDirInfo
             OptionsBackground.Items.Add(OptionsFile.Name.Substring(0, OptionsFile.Name.IndexOf(".")))
@@ -376,7 +376,7 @@ Partial Public Class Form1
         Dim SkinsDir As DirectoryInfo
         Dim SkinsDirInfo() As FileInfo
         Dim SkinsFile As FileInfo
-        SkinsDir = New DirectoryInfo(CurrentFolder + "\Backgrounds\SkinPage")
+        SkinsDir = New DirectoryInfo(CurrentFolder + "/Backgrounds/SkinPage")
         SkinsDirInfo = SkinsDir.GetFiles("*.jpg")
         For Each SkinsFile In SkinsDirInfo
             SkinsBackground.Items.Add(SkinsFile.Name.Substring(0, SkinsFile.Name.IndexOf(".")))
@@ -384,7 +384,7 @@ Partial Public Class Form1
         Dim DetectorDir As DirectoryInfo
         Dim DetectorDirInfo() As FileInfo
         Dim DetectorFile As FileInfo
-        DetectorDir = New DirectoryInfo(CurrentFolder + "\Backgrounds\Detector")
+        DetectorDir = New DirectoryInfo(CurrentFolder + "/Backgrounds/Detector")
         DetectorDirInfo = DetectorDir.GetFiles("*.jpg")
         For Each DetectorFile In DetectorDirInfo
             MetalDetectorBack.Items.Add(DetectorFile.Name.Substring(0, DetectorFile.Name.IndexOf(".")))
@@ -404,7 +404,7 @@ Partial Public Class Form1
         ' Searching for compass-skins
         Dim CompassDir As DirectoryInfo
         ' This local DirectoryInfo hides the CompassDir string field that LoadConfig sets.
-        CompassDir = New DirectoryInfo(CurrentFolder + "\Compass")
+        CompassDir = New DirectoryInfo(CurrentFolder + "/Compass")
         Dim ComDirList As DirectoryInfo()
         ComDirList = CompassDir.GetDirectories()
         Dim CompassFolder As DirectoryInfo
@@ -430,7 +430,7 @@ Partial Public Class Form1
         LevelBack.Dock = DockStyle.Fill
 
         ' Setting bubbles  for Page4
-        BubbleVert.Image = New Bitmap(CurrentFolder + "\Images\Level\Bubble.jpg")
+        BubbleVert.Image = New Bitmap(CurrentFolder + "/Images/Level/Bubble.jpg")
         BubbleVert.Width = BubbleVert.Image.Width
         BubbleVert.Height = BubbleVert.Image.Height
         BubbleVert.Top = 416
@@ -439,10 +439,10 @@ Partial Public Class Form1
         BubbleVert.Left = 244 - (BubbleVert.Width / 2)
 
         ' Setting lines
-        Vert1.Image = New Bitmap(CurrentFolder + "\Images\Level\Vertical.jpg")
-        Vert2.Image = New Bitmap(CurrentFolder + "\Images\Level\Vertical.jpg")
-        Horiz1.Image = New Bitmap(CurrentFolder + "\Images\Level\Horizontal.jpg")
-        Horiz2.Image = New Bitmap(CurrentFolder + "\Images\Level\Horizontal.jpg")
+        Vert1.Image = New Bitmap(CurrentFolder + "/Images/Level/Vertical.jpg")
+        Vert2.Image = New Bitmap(CurrentFolder + "/Images/Level/Vertical.jpg")
+        Horiz1.Image = New Bitmap(CurrentFolder + "/Images/Level/Horizontal.jpg")
+        Horiz2.Image = New Bitmap(CurrentFolder + "/Images/Level/Horizontal.jpg")
         Vert1.Top = 80
         ' The two vertical lines sit 30 pixels left and 27 pixels right of the page center.
         Vert1.Left = (Page3.Width / 2) - 30
@@ -462,7 +462,7 @@ Partial Public Class Form1
         Horiz2.Height = Horiz2.Image.Height
 
         ' Setting bubbles for Page3
-        BubbleHoriz.Image = New Bitmap(CurrentFolder + "\Images\Level\Bubble.jpg")
+        BubbleHoriz.Image = New Bitmap(CurrentFolder + "/Images/Level/Bubble.jpg")
         BubbleHoriz.Width = (BubbleHoriz.Image.Size.Width)
         BubbleHoriz.Height = BubbleHoriz.Image.Size.Height
         BubbleHoriz.Top = 85
@@ -474,7 +474,7 @@ Partial Public Class Form1
         Dim LevelDirector As DirectoryInfo
         Dim LevelDirList As FileInfo()
         Dim LevelFile As FileInfo
-        LevelDirector = New DirectoryInfo(CurrentFolder + "\Backgrounds\Level")
+        LevelDirector = New DirectoryInfo(CurrentFolder + "/Backgrounds/Level")
         LevelDirList = LevelDirector.GetFiles("*.jpg")
 
         For Each LevelFile In LevelDirList
@@ -487,20 +487,20 @@ Partial Public Class Form1
     Private Sub ButtonsInitialization()
 
         ' SetWP buttons picture and other things
-        SetWP_Button.Image = New Bitmap(CurrentFolder + "\Images\Buttons\setwaypoint_up.jpg")
+        SetWP_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/setwaypoint_up.jpg")
         SetWP_Button.Width = SetWP_Button.Image.Width
         SetWP_Button.Height = SetWP_Button.Image.Height
         ' Buttons are centered on a fixed x of 240, not on the page width.
         SetWP_Button.Left = 240 - (SetWP_Button.Width / 2)
 
         ' DeleteWP buttons picture and other things
-        DeleteWP_Button.Image = New Bitmap(CurrentFolder + "\Images\Buttons\delwaypoint_disable.jpg")
+        DeleteWP_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/delwaypoint_disable.jpg")
         DeleteWP_Button.Width = DeleteWP_Button.Image.Width
         DeleteWP_Button.Height = DeleteWP_Button.Image.Height
         DeleteWP_Button.Left = 240 - (DeleteWP_Button.Width / 2)
 
         ' Detector's button
-        Detector_Button.Image = New Bitmap(CurrentFolder + "\Images\Buttons\startdetector_up.jpg")
+        Detector_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/startdetector_up.jpg")
         Detector_Button.Width = Detector_Button.Image.Width
         Detector_Button.Height = Detector_Button.Image.Height
         Detector_Button.Left = 240 - (Detector_Button.Width / 2)

@@ -125,7 +125,7 @@ Partial Public Class Form1
         Else
 
             'Some initialization stuff
-            Assembly = System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase
+            Assembly = System.Reflection.Assembly.GetExecutingAssembly.Location
             CurrentFolder = System.IO.Path.GetDirectoryName(Assembly)
 
             'Acceleration direction
@@ -165,7 +165,7 @@ Partial Public Class Form1
                 'GPS Open Connection
                 GPS.Open()
                 GPSTimer.Enabled = True
-                GPSonoff.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+                GPSonoff.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
 
             Else
 
@@ -207,8 +207,8 @@ Partial Public Class Form1
             '-=-=-=-=-=-=-=-=-=-=-=-=-=-=-=-=-=-=-=
 
             'Load compass direction images (after loading configuration - it contains compass version to load)
-            BackGround.Image = New Bitmap(CurrentFolder & "\Compass\" & CompassDir & "\Background.jpg")
-            Compass.Image = New Bitmap(CurrentFolder & "\Compass\" & CompassDir & "\0.jpg")
+            BackGround.Image = New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/Background.jpg")
+            Compass.Image = New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/0.jpg")
 
             'Set focus to main form directly in case of the keypad interruption
             Compass.Focus()
@@ -362,7 +362,7 @@ Partial Public Class Form1
                 MetalDetectorTimer.Enabled = False
                 ' Stopping the detector mid-run resets its button and bar, the same as pressing
                 ' stop.
-                Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\startdetector_up.jpg")
+                Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/startdetector_up.jpg")
                 DetectorBar.Width = 0
 
             End If
@@ -684,7 +684,7 @@ Partial Public Class Form1
                 WP.Latitude = Sexagesimal2Decimal(LatDeg.Text & " " & LatMin.Text & " " & LatSec.Text)
                 WP.Longitude = Sexagesimal2Decimal(LonDeg.Text & " " & LonMin.Text & " " & LonSec.Text)
                 'Activate the delete button when the value is set
-                DeleteWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\delwaypoint_up.jpg")
+                DeleteWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/delwaypoint_up.jpg")
                 DeleteWP_Button.Enabled = True
                 SetWP_Button.Focus()
 
@@ -706,7 +706,7 @@ Partial Public Class Form1
                 WP.Latitude = Val(WPLat.Text)
                 WP.Longitude = Val(WPLon.Text)
                 'Activate the delete button when the value is set
-                DeleteWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\delwaypoint_up.jpg")
+                DeleteWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/delwaypoint_up.jpg")
                 DeleteWP_Button.Enabled = True
                 SetWP_Button.Focus()
 
@@ -797,7 +797,7 @@ Partial Public Class Form1
             WP.Longitude = 0
             DTW.Text = "Destination: N/A"
             DeleteWP_Button.Enabled = False
-            DeleteWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\delwaypoint_disable.jpg")
+            DeleteWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/delwaypoint_disable.jpg")
             Compass.Focus()
 
         End If
@@ -952,7 +952,7 @@ Partial Public Class Form1
 
             MetalDetectorTimer.Enabled = False
             LevelTimer.Enabled = True
-            Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\startdetector_up.jpg")
+            Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/startdetector_up.jpg")
             DetectorBar.Width = 0
             DetectorBar.Refresh()
 
@@ -963,7 +963,7 @@ Partial Public Class Form1
             DetectorStartValue = Position.Heading
             LevelTimer.Enabled = False
             MetalDetectorTimer.Enabled = True
-            Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\stopdetector_up.jpg")
+            Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/stopdetector_up.jpg")
 
         End If
 

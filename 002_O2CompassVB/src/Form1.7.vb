@@ -83,24 +83,24 @@ Partial Public Class Form1
 
     Private Sub SetWP_Pic_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SetWP_Button.MouseDown
         Vibrate()
-        SetWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\setwaypoint_dn.jpg")
+        SetWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/setwaypoint_dn.jpg")
     End Sub
 
     Private Sub SetWP_Pic_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SetWP_Button.MouseUp
-        SetWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\setwaypoint_up.jpg")
+        SetWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/setwaypoint_up.jpg")
     End Sub
 
     Private Sub DeleteWP_Pic_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DeleteWP_Button.MouseDown
         ' The pressed image is shown only while the button is enabled.
         If DeleteWP_Button.Enabled = True Then
             Vibrate()
-            DeleteWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\delwaypoint_dn.jpg")
+            DeleteWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/delwaypoint_dn.jpg")
         End If
     End Sub
 
-    Private Sub DeleteWP_Pic_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub DeleteWP_Pic_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DeleteWP_Button.MouseUp
         If DeleteWP_Button.Enabled = True Then
-            DeleteWP_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\delwaypoint_up.jpg")
+            DeleteWP_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/delwaypoint_up.jpg")
         End If
     End Sub
 
@@ -109,17 +109,17 @@ Partial Public Class Form1
         ' The pressed image follows the timer's current state, so it shows the action a tap will
         ' take: stop while the detector runs, start while it is idle.
         If MetalDetectorTimer.Enabled = True Then
-            Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\stopdetector_dn.jpg")
+            Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/stopdetector_dn.jpg")
         Else
-            Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\startdetector_dn.jpg")
+            Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/startdetector_dn.jpg")
         End If
     End Sub
 
     Private Sub Detector_Button_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Detector_Button.MouseUp
         If MetalDetectorTimer.Enabled = True Then
-            Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\stopdetector_up.jpg")
+            Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/stopdetector_up.jpg")
         Else
-            Detector_Button.Image = New Bitmap(CurrentFolder & "\Images\Buttons\startdetector_up.jpg")
+            Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/startdetector_up.jpg")
         End If
     End Sub
 
@@ -129,13 +129,13 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub SetRadioButtons(ByVal Butt As String)
         If KMCHECK = True Then
-            KM.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            KM.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
         End If
         If MILESCHECK = True Then
-            MILES.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            MILES.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
         End If
         If NAUTICALCHECK = True Then
-            NAUTICAL.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            NAUTICAL.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
         End If
         KMCHECK = False
         MILESCHECK = False
@@ -151,13 +151,13 @@ Partial Public Class Form1
             NAUTICALCHECK = True
         End If
         If KMCHECK = True Then
-            KM.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            KM.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
         End If
         If MILESCHECK = True Then
-            MILES.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            MILES.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
         End If
         If NAUTICALCHECK = True Then
-            NAUTICAL.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            NAUTICAL.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
         End If
         ' SetUnits runs after the flags change, so it sees the new choice.
         SetUnits()
@@ -180,10 +180,10 @@ Partial Public Class Form1
 
     Private Sub SaveWP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveWP.Click
         If SAVEWPCHECK = False Then
-            SaveWP.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            SaveWP.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
             SAVEWPCHECK = True
         Else
-            SaveWP.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            SaveWP.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
             SAVEWPCHECK = False
         End If
         Vibrate()
@@ -191,10 +191,10 @@ Partial Public Class Form1
 
     Private Sub SetWP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetWP.Click
         If SETWPCHECK = False Then
-            SetWP.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            SetWP.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
             SETWPCHECK = True
         Else
-            SetWP.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            SetWP.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
             SETWPCHECK = False
         End If
         Vibrate()
@@ -232,7 +232,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub DecimalSexa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DecimalSexa.Click
         If DecSexa = False Then
-            DecimalSexa.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            DecimalSexa.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
             DecSexa = True
             WPLat.Visible = False
             WPLon.Visible = False
@@ -243,7 +243,7 @@ Partial Public Class Form1
             LonDeg.Visible = True
             LonMin.Visible = True
         Else
-            DecimalSexa.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            DecimalSexa.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
             DecSexa = False
             LatDeg.Visible = False
             LatMin.Visible = False
@@ -264,12 +264,12 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub GPSonoff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GPSonoff.Click
         If GPSWork = False Then
-            GPSonoff.Image = New Bitmap(CurrentFolder & "\Images\Checked.jpg")
+            GPSonoff.Image = New Bitmap(CurrentFolder & "/Images/Checked.jpg")
             GPSWork = True
             GPS.Open()
             GPSTimer.Enabled = True
         Else
-            GPSonoff.Image = New Bitmap(CurrentFolder & "\Images\Unchecked.jpg")
+            GPSonoff.Image = New Bitmap(CurrentFolder & "/Images/Unchecked.jpg")
             GPSWork = False
             GPSTimer.Enabled = False
             GPS.Close()
@@ -293,15 +293,15 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub CompassSkin_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompassSkin.SelectedIndexChanged
         CompassDir = CompassSkin.Items(CompassSkin.SelectedIndex)
-        BackGround.Image = New Bitmap(CurrentFolder & "\Compass\" & CompassDir & "\Background.jpg")
+        BackGround.Image = New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/Background.jpg")
         'Set Img Name(Divide by 2 is to make it like a 360degree compass)
         'NO vibrate. This is immediate effect.  
-        imgName = ((360 - position.Heading) / 2)
+        imgName = ((360 - position.Heading) \ 2)
 
         ' '' Set compass Img 
-        Dim CompImg As New Bitmap(CurrentFolder & "\Compass\" & CompassDir & "\" & imgName & ".jpg")
-        ' For example, a heading of 90 gives (360 - 90) / 2 = 135, so "135.jpg" is loaded from the
-        ' skin folder.
+        Dim CompImg As New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/" & imgName & ".jpg")
+        ' For example, a heading of 90 gives (360 - 90) \ 2 = 135, so "135.jpg" is loaded from the
+        ' skin folder, and 91 gives 134, as in Timer1_Tick.
         Compass.Image = CompImg
     End Sub
 
@@ -311,35 +311,35 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub LevelBacks_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LevelBacks.SelectedIndexChanged
         Dim img As String
-        img = CurrentFolder + "\Backgrounds\Level\" + LevelBacks.Items(LevelBacks.SelectedIndex) + ".jpg"
+        img = CurrentFolder + "/Backgrounds/Level/" + LevelBacks.Items(LevelBacks.SelectedIndex) + ".jpg"
         LevelBack.Image = New Bitmap(img)
     End Sub
 
     Private Sub WayPointBack_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WayPointBack.SelectedIndexChanged
         Dim img As String
-        img = CurrentFolder + "\Backgrounds\Waypoint\" + WayPointBack.Items(WayPointBack.SelectedIndex) + ".jpg"
+        img = CurrentFolder + "/Backgrounds/Waypoint/" + WayPointBack.Items(WayPointBack.SelectedIndex) + ".jpg"
         Page2Background.Image = New Bitmap(img)
     End Sub
 
     Private Sub OptionsBackground_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsBackground.SelectedIndexChanged
         Dim img As String
-        img = CurrentFolder + "\Backgrounds\Options\" + OptionsBackground.Items(OptionsBackground.SelectedIndex) + ".jpg"
+        img = CurrentFolder + "/Backgrounds/Options/" + OptionsBackground.Items(OptionsBackground.SelectedIndex) + ".jpg"
         OptionsBack.Image = New Bitmap(img)
     End Sub
 
     Private Sub SkinsBackground_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkinsBackground.SelectedIndexChanged
         Dim img As String
-        img = CurrentFolder + "\Backgrounds\SkinPage\" + SkinsBackground.Items(SkinsBackground.SelectedIndex) + ".jpg"
+        img = CurrentFolder + "/Backgrounds/SkinPage/" + SkinsBackground.Items(SkinsBackground.SelectedIndex) + ".jpg"
         SkinsBack.Image = New Bitmap(img)
     End Sub
 
     Private Sub MetalDetectorBack_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MetalDetectorBack.SelectedIndexChanged
         Dim img As String
-        img = CurrentFolder + "\Backgrounds\Detector\" + MetalDetectorBack.Items(MetalDetectorBack.SelectedIndex) + ".jpg"
+        img = CurrentFolder + "/Backgrounds/Detector/" + MetalDetectorBack.Items(MetalDetectorBack.SelectedIndex) + ".jpg"
         DetectorBack.Image = New Bitmap(img)
         Dim imgbar As String
         ' The bar image has the same name as the background, inside the Bar subfolder.
-        imgbar = CurrentFolder + "\Backgrounds\Detector\Bar\" + MetalDetectorBack.Items(MetalDetectorBack.SelectedIndex) + ".jpg"
+        imgbar = CurrentFolder + "/Backgrounds/Detector/Bar/" + MetalDetectorBack.Items(MetalDetectorBack.SelectedIndex) + ".jpg"
         DetectorBar.Image = New Bitmap(imgbar)
         ' The bar starts empty until the next detector tick sets its width. Its height follows the
         ' new image.
