@@ -41,8 +41,7 @@ Friend Module Phone
     Function StartCompass(Optional ByVal keepConfig As Boolean = False) As O2Compass_VB.Form1
         CloseAll()
         If Not keepConfig Then File.Delete(ConfigFile)
-        Dim form As New O2Compass_VB.Form1()
-        Started.Add(form)
+        Dim form As O2Compass_VB.Form1 = MakeCompass()
         StartMessage = Answer(DialogResult.OK, AddressOf form.Show)
         Pump()
         Return form
@@ -89,6 +88,13 @@ Friend Module Phone
         Next
         Started.Clear()
     End Sub
+
+    ''' <summary>A new O2CompassVB form, not shown; CloseAll closes it.</summary>
+    Function MakeCompass() As O2Compass_VB.Form1
+        Dim form As New O2Compass_VB.Form1()
+        Started.Add(form)
+        Return form
+    End Function
 
     Sub Pump(Optional ByVal milliseconds As Integer = 100)
         Dim until As Date = Date.Now.AddMilliseconds(milliseconds)
