@@ -142,27 +142,13 @@ Public Class CompassTests
 
     <Fact>
     Public Sub FlashArgumentRunsTheTorchModeWithoutTheCompassSetup()
-        CloseAll()
-        Dim form As O2Compass_VB.Form1 = Nothing
-        Dim output As String = NativeOutput(
-            Sub()
-                Using comeBack As New System.Windows.Forms.Timer With {.Interval = 500}
-                    AddHandler comeBack.Tick,
-                        Sub()
-                            comeBack.Stop()
-                            form = Application.OpenForms.OfType(Of O2Compass_VB.Form1)().Single()
-                            Raise(form, "Form1_Activated")
-                            Assert.False(form.IsDisposed)
-                            Raise(form, "Form1_Activated")
-                        End Sub
-                    comeBack.Start()
-                    Try
-                        O2Compass_VB.Form1.Main({"-flash"})
-                    Finally
-                        SetMember(GetType(O2Compass_VB.Form1), "FlashRun", False)
-                    End Try
-                End Using
-            End Sub)
+        Dim output As String = Nothing
+        Dim form As O2Compass_VB.Form1
+        Try
+            form = RunTorch(Of O2Compass_VB.Form1)(Sub() O2Compass_VB.Form1.Main({"-flash"}), output)
+        Finally
+            SetMember(GetType(O2Compass_VB.Form1), "FlashRun", False)
+        End Try
         Assert.True(form.IsDisposed)
         Assert.Null(Member(form, "CurrentFolder"))
         Assert.Matches("flash on\nShowWindow window 0x[0-9a-f]+ command 6 \(minimize\)\nflash off\n$", output)

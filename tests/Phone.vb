@@ -151,6 +151,32 @@ Friend Module Phone
         Return text
     End Function
 
+    ''' <summary>
+    ''' Runs a program's Main in torch mode. Half a second in, its form is activated twice: a display
+    ''' without a window manager activates no window, so the first stands for the opening and the
+    ''' second for the return to the front. Gives the form, and in output what the stand-ins wrote.
+    ''' </summary>
+    Function RunTorch(Of T As Form)(ByVal main As Action, ByRef output As String) As T
+        CloseAll()
+        Dim form As T = Nothing
+        output = NativeOutput(
+            Sub()
+                Using comeBack As New System.Windows.Forms.Timer With {.Interval = 500}
+                    AddHandler comeBack.Tick,
+                        Sub()
+                            comeBack.Stop()
+                            form = Application.OpenForms.OfType(Of T)().Single()
+                            Raise(form, "Form1_Activated")
+                            Assert.False(form.IsDisposed)
+                            Raise(form, "Form1_Activated")
+                        End Sub
+                    comeBack.Start()
+                    main()
+                End Using
+            End Sub)
+        Return form
+    End Function
+
     ''' <summary>What the stand-ins in stubs/ write on stderr while action runs.</summary>
     Function NativeOutput(ByVal action As Action) As String
         Dim log As String = Path.GetTempFileName()
