@@ -126,6 +126,24 @@ Public Class CompassTests
     End Sub
 
     <Fact>
+    Public Sub BacklightIsKeptOnAndTimersPauseWhileTheFormIsNotInFrontThenResumeForThePageInFront()
+        Orientation(100)
+        Dim form As Object = StartCompass()
+        Assert.Equal("SetDevicePower BKL1: D0" & vbLf, NativeOutput(Sub() Raise(form, "SystemIdleTimer_Tick")))
+
+        For Each page As Integer In {1, 3}
+            Raise(form, "Form1_Deactivate")
+            Assert.False(Member(form, "SystemIdleTimer").Enabled Or Member(form, "CompassTimer").Enabled Or Member(form, "LevelTimer").Enabled)
+            Raise(form, "Form1_Activated")
+            Assert.True(Member(form, "SystemIdleTimer").Enabled)
+            Assert.Equal(page = 1, Member(form, "CompassTimer").Enabled)
+            Assert.Equal(page = 3, Member(form, "LevelTimer").Enabled)
+            Swipe(form, 400, 100)
+            Swipe(form, 400, 100)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub FlashMenuTogglesTheFlashAndMinimizeCallsShowWindowWith6()
         Orientation(100)
         Dim form As Object = StartCompass()

@@ -69,6 +69,33 @@ Public Class GpsTests
     End Sub
 
     <Fact>
+    Public Sub WaypointFieldsShowTheSoftKeyboardWhileTheyHaveFocus()
+        Orientation(100)
+        Dim form As Object = StartCompass()
+        Swipe(form, 400, 100)
+        Dim panel As Object = Member(form, "InputPanel1")
+        Const ShownThenHidden As String = "input panel shown" & vbLf & "input panel hidden" & vbLf
+        Assert.Equal(ShownThenHidden, NativeOutput(
+            Sub()
+                Member(form, "WPLat").Focus()
+                Assert.True(panel.Enabled)
+                Member(form, "WPLat").Text = "51,6"
+                Member(form, "WPLon").Text = "0,1"
+                Raise(form, "SetWaypoint_Click")
+            End Sub))
+        Assert.False(panel.Enabled)
+
+        Raise(form, "DecimalSexa_Click")
+        Assert.Equal(ShownThenHidden, NativeOutput(
+            Sub()
+                Member(form, "LatMin").Focus()
+                Assert.True(panel.Enabled)
+                Member(form, "SetWP_Button").Focus()
+            End Sub))
+        Assert.False(panel.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub WaypointWithoutCoordinatesIsRefusedAndDeleteAsksBeforeClearingIt()
         Orientation(100)
         Dim form As Object = StartCompass()
