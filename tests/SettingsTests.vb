@@ -132,7 +132,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub ConfigNamingASkinThatNoListHoldsFallsBackToOriginal()
+    Public Sub ConfigNamingASkinThatNoListHoldsFallsBackToOriginalOrWithoutOriginalToNone()
         Try
             IO.File.WriteAllLines(ConfigFile, {"False", "False", "", "", "True", "False", "False", "Gone", "Gone", "Gone", "Gone", "Gone",
                                                "False", "True", "Gone", "", "", "", "", "", ""})
@@ -143,6 +143,18 @@ Public Class SettingsTests
             For Each list As String In Lists
                 Assert.Equal("Original", Member(form, list).SelectedItem)
             Next
+
+            ' Lists that hold no "Original" either, here no pictures at all, stay unselected and are
+            ' saved as empty lines.
+            Dim bare As Object = MakeCompass()
+            SetMember(bare, "CurrentFolder", Folder)
+            Run(bare, "LoadConfig")
+            Assert.Equal("Original", Member(bare, "CompassDir"))
+            For Each list As String In Lists
+                Assert.Equal(-1, Member(bare, list).SelectedIndex)
+            Next
+            Run(bare, "SaveConfig")
+            Assert.Equal({"", "", "", "", ""}, IO.File.ReadAllLines(ConfigFile).Skip(7).Take(5))
         Finally
             IO.File.Delete(ConfigFile)
         End Try

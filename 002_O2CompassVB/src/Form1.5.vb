@@ -62,8 +62,9 @@ Partial Public Class Form1
             If Temp = "" Then Temp = "Original"
             ' The list boxes must already be filled before this runs, since the saved name is
             ' matched against their Items. The first pass looks for the saved name; if none
-            ' matches, the next pass looks for "Original". If the list already has a selection,
-            ' the loop is skipped and the saved name is not applied.
+            ' matches, the next pass looks for "Original", and a list without it stays unselected.
+            ' If the list already has a selection, the loop is skipped and the saved name is not
+            ' applied.
             While LevelBacks.SelectedIndex = -1
 
                 ' Getting the background's index from LevelBacks
@@ -77,6 +78,7 @@ Partial Public Class Form1
                 ' Checking index. (If is -1 means we found incorrect path
                 ' our fails to open files for drawing.
                 ' If is happen we going to open default one.)
+                If LevelBacks.SelectedIndex = -1 And Temp = "Original" Then Exit While
                 If LevelBacks.SelectedIndex = -1 Then
                     Temp = "Original"
                 End If
@@ -90,6 +92,7 @@ Partial Public Class Form1
                 For I As Integer = 0 To CompassSkin.Items.Count - 1
                     If CompassSkin.Items(I) = CompassDir Then CompassSkin.SelectedIndex = I
                 Next
+                If CompassSkin.SelectedIndex = -1 And CompassDir = "Original" Then Exit While
                 If CompassSkin.SelectedIndex = -1 Then CompassDir = "Original"
             End While
 
@@ -100,6 +103,7 @@ Partial Public Class Form1
                 For I As Integer = 0 To WayPointBack.Items.Count - 1
                     If WayPointBack.Items(I) = Temp Then WayPointBack.SelectedIndex = I
                 Next
+                If WayPointBack.SelectedIndex = -1 And Temp = "Original" Then Exit While
                 If WayPointBack.SelectedIndex = -1 Then Temp = "Original"
             End While
 
@@ -110,6 +114,7 @@ Partial Public Class Form1
                 For I As Integer = 0 To OptionsBackground.Items.Count - 1
                     If OptionsBackground.Items(I) = Temp Then OptionsBackground.SelectedIndex = I
                 Next
+                If OptionsBackground.SelectedIndex = -1 And Temp = "Original" Then Exit While
                 If OptionsBackground.SelectedIndex = -1 Then Temp = "Original"
             End While
 
@@ -119,6 +124,7 @@ Partial Public Class Form1
                 For I As Integer = 0 To SkinsBackground.Items.Count - 1
                     If SkinsBackground.Items(I) = Temp Then SkinsBackground.SelectedIndex = I
                 Next
+                If SkinsBackground.SelectedIndex = -1 And Temp = "Original" Then Exit While
                 If SkinsBackground.SelectedIndex = -1 Then Temp = "Original"
             End While
 
@@ -135,6 +141,7 @@ Partial Public Class Form1
                 For I As Integer = 0 To MetalDetectorBack.Items.Count - 1
                     If MetalDetectorBack.Items(I) = Temp Then MetalDetectorBack.SelectedIndex = I
                 Next
+                If MetalDetectorBack.SelectedIndex = -1 And Temp = "Original" Then Exit While
                 If MetalDetectorBack.SelectedIndex = -1 Then Temp = "Original"
             End While
 
