@@ -12,10 +12,19 @@ Public Class RulesTests
     End Sub
 
     <Fact>
-    Public Sub Sexagesimal2DecimalTakesEitherDecimalMarkAndNeedsBothSpaces()
+    Public Sub Sexagesimal2DecimalTakesEitherDecimalMarkInEitherCultureASignAndNeedsBothSpaces()
         Assert.Equal(40.446111, Run(Form, "Sexagesimal2Decimal", "40 26 46"), 6)
-        Assert.Equal(46.512917, Run(Form, "Sexagesimal2Decimal", "46 30 46,5"), 6)
-        Assert.Equal(46.512917, Run(Form, "Sexagesimal2Decimal", "46 30 46.5"), 6)
+        Assert.Equal(-33.866667, Run(Form, "Sexagesimal2Decimal", "-33 52 0"), 6)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            For Each name As String In {"de-DE", "en-US"}
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(name)
+                Assert.Equal(46.512917, Run(Form, "Sexagesimal2Decimal", "46 30 46,5"), 6)
+                Assert.Equal(46.512917, Run(Form, "Sexagesimal2Decimal", "46 30 46.5"), 6)
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Assert.Throws(Of ArgumentOutOfRangeException)(Sub() Run(Form, "Sexagesimal2Decimal", "46 3046"))
     End Sub
 

@@ -215,9 +215,11 @@ Partial Public Class Form1
         Coordinate = Coordinate.Substring(Coordinate.IndexOf(" ") + 1, Coordinate.Length - Coordinate.IndexOf(" ") - 1)
         'Get Secs
         Dim Secs As String = Coordinate.Substring(0, Coordinate.Length)
-        Secs = Secs.Replace(".", ",")
+        Secs = Secs.Replace(",", ".")
         'Convert to 0-0.9999999(One Degree)
-        Dim DegreesToFraction As Double = (Convert.ToDouble(Mins) + (Convert.ToDouble(Secs) / 60)) / 60
+        Dim DegreesToFraction As Double = (Convert.ToDouble(Mins) + (Convert.ToDouble(Secs, Globalization.CultureInfo.InvariantCulture) / 60)) / 60
+        ' South and west take the sign of the degrees, "-0" included.
+        If Degrees.StartsWith("-") Then DegreesToFraction = -DegreesToFraction
 
         'Result is Degree + NewFraction
         Dim DecimalDegree As Double = Convert.ToDouble(Degrees) + DegreesToFraction
