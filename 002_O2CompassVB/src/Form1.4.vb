@@ -91,7 +91,9 @@ Partial Public Class Form1
                 ' loads 180.jpg, so the skin folder needs an image for every result reached.
                 imgName = (360 - position.Heading) \ 2
                 Dim CompassImage As New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/" & imgName & ".jpg")
+                Dim OldImage As Image = Compass.Image
                 Compass.Image = CompassImage
+                If OldImage IsNot Nothing Then OldImage.Dispose()
 
                 Heading = position.Heading
 

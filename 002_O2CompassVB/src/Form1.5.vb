@@ -16,10 +16,11 @@ Partial Public Class Form1
     ''' or each later field is read from the wrong line.
     ''' </summary>
     Private Sub LoadConfig()
+        Dim ConfigFile As FileStream = Nothing
         Try
 
             ' Read stream
-            Dim ConfigFile As New FileStream(CurrentFolder + "/config.ini", FileMode.Open, FileAccess.Read)
+            ConfigFile = New FileStream(CurrentFolder + "/config.ini", FileMode.Open, FileAccess.Read)
             Dim TempForReadingConfig As New StreamReader(ConfigFile)
 
             ' Read config. data
@@ -229,6 +230,7 @@ Partial Public Class Form1
 
         Catch
 
+            If ConfigFile IsNot Nothing Then ConfigFile.Close()
             ' If we got error, we're going to just write default values for startup.
             DeleteWP_Button.Image = New Bitmap(CurrentFolder + "/Images/Buttons/delwaypoint_disable.jpg")
             ' Any exception lands here, including one partway through the file. Values read before

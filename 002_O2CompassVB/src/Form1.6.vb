@@ -470,6 +470,11 @@ Partial Public Class Form1
 
             If GPSDatasHere Then
 
+                ' Cleared before the update, so a fix that arrives during this tick shows on the
+                ' next one; the local copy keeps this tick to one fix.
+                GPSDatasHere = False
+                Dim GPSDatas As LocationChangedEventArgs = Me.GPSDatas
+
                 'Read the available GPS data
                 'I use reference letters for the distance vincenty function
                 If GPSDatas.Position.Latitude < 0 Then
@@ -496,8 +501,8 @@ Partial Public Class Form1
                     LatTXT.Text = GPSDatas.Position.LatitudeInDegreesMinutesSeconds.Degrees.ToString() & "° " & GPSDatas.Position.LatitudeInDegreesMinutesSeconds.Minutes.ToString() & "' " & GPSDatas.Position.LatitudeInDegreesMinutesSeconds.Seconds.ToString("#0.000") & """"
                     LongTXT.Text = GPSDatas.Position.LongitudeInDegreesMinutesSeconds.Degrees.ToString() & "° " & GPSDatas.Position.LongitudeInDegreesMinutesSeconds.Minutes.ToString() & "' " & GPSDatas.Position.LongitudeInDegreesMinutesSeconds.Seconds.ToString("#0.000") & """"
                     'Smaller font for longer numbers
-                    Dim SmallFont As New Font("Tahoma", 8, FontStyle.Regular)
-                    Dim NormalFont As New Font("Tahoma", 9, FontStyle.Regular)
+                    Static SmallFont As New Font("Tahoma", 8, FontStyle.Regular)
+                    Static NormalFont As New Font("Tahoma", 9, FontStyle.Regular)
 
                     ' Longer than 15 characters switches to 8 pt so the text fits the label.
                     If LongTXT.Text.Length > 15 Then
@@ -535,24 +540,20 @@ Partial Public Class Form1
                 'Precision estimation
                 Select Case GPSDatas.Position.PositionDilutionOfPrecision
 
-                    Case 1
+                    Case Is <= 1
                         PrecisionTXT.Text = "Precision: Ideal"
-                    Case 1.1 To 2
+                    Case Is <= 2
                         PrecisionTXT.Text = "Precision: Excellent"
-                    Case 2.1 To 5
+                    Case Is <= 5
                         PrecisionTXT.Text = "Precision: Good"
-                    Case 5.1 To 10
+                    Case Is <= 10
                         PrecisionTXT.Text = "Precision: Moderate"
-                    Case 10.1 To 20
+                    Case Is <= 20
                         PrecisionTXT.Text = "Precision: Fair"
                     Case Is > 20
                         PrecisionTXT.Text = "Precision: Poor"
 
                 End Select
-
-                ' Cleared only after a full update, so a fix that arrives during this tick shows
-                ' on the next one.
-                GPSDatasHere = False
 
             End If
 
@@ -636,6 +637,8 @@ Partial Public Class Form1
             Dim cosLambda As Double = Math.Cos(lambda)
             sinSigma = Math.Sqrt((cosU2 * sinLambda) * (cosU2 * sinLambda) + _
                         (cosU1 * sinU2 - sinU1 * cosU2 * cosLambda) * (cosU1 * sinU2 - sinU1 * cosU2 * cosLambda))
+            ' The same point twice: no distance.
+            If sinSigma = 0 Then Return 0
 
             cosSigma = sinU1 * sinU2 + cosU1 * cosU2 * cosLambda
             sigma = Math.Atan2(sinSigma, cosSigma)
@@ -933,11 +936,13 @@ Partial Public Class Form1
             e.Graphics.DrawPolygon(BigPen, NeedleCoordinates)
             Dim brush As New SolidBrush(Color.FromArgb(&H78FF0000))
             e.Graphics.FillPolygon(brush, NeedleCoordinates)
+            brush.Dispose()
 
             Dim NeedleBackgroundCoordinates() As Point = {WP_NeedleBack(0), WP_NeedleBack(1), WP_NeedleBack(2)}
             e.Graphics.DrawPolygon(SmallPen, NeedleBackgroundCoordinates)
             Dim BackgroundBrush As New SolidBrush(Color.FromArgb(&H780000FF))
             e.Graphics.FillPolygon(BackgroundBrush, NeedleBackgroundCoordinates)
+            BackgroundBrush.Dispose()
 
         End If
 
