@@ -27,7 +27,7 @@ Public Class SettingsTests
     Public Sub OptionsKeepOneDistanceUnitAndToggleTheirSettings()
         Orientation(100)
         Dim form As Object = StartCompass()
-        Raise(form, "MenuItem3_Click")
+        Raise(form, "OptionsMenu_Click")
         Assert.True(Member(form, "OptionsMenu").Checked)
         Assert.Equal(0, Member(form, "Page5").Left)
 
@@ -52,7 +52,7 @@ Public Class SettingsTests
         Assert.False(Member(form, "WPLat").Visible)
         Assert.False(Member(form, "GPSTimer").Enabled)
 
-        Raise(form, "MenuItem4_Click")
+        Raise(form, "SkinsMenu_Click")
         Assert.False(Member(form, "OptionsMenu").Checked)
         Assert.True(Member(form, "SkinsMenu").Checked)
         Assert.Equal(480, Member(form, "Page5").Left)
@@ -105,7 +105,7 @@ Public Class SettingsTests
             For Each list As String In Lists
                 Member(form, list).SelectedItem = "Night"
             Next
-            Raise(form, "MenuItem5_Click")
+            Raise(form, "ExitMenu_Click")
             Assert.True(Member(form, "ExitPic").Visible)
             Assert.True(Member(form, "ClosingTimer").Enabled)
             Assert.Equal(21, IO.File.ReadAllLines(ConfigFile).Length)

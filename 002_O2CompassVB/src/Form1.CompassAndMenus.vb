@@ -39,7 +39,7 @@ Partial Public Class Form1
         Return True
     End Function
 
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitMenu.Click
+    Private Sub ExitMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitMenu.Click
         ' During recalibration this menu item reads "Skip" and only sets SkipBool.
         If ExitMenu.Text = "Skip" Then
             SkipBool = True
@@ -60,7 +60,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FlashMenu.Click
+    Private Sub FlashMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FlashMenu.Click
         ' Changed stops the second block from reversing the first during the same click. It is
         ' cleared at the end.
         If FlashMenu.Text = "Turn OFF Flash" And Changed = False Then
@@ -78,7 +78,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompassTimer.Tick
+    Private Sub CompassTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompassTimer.Tick
         If CloseApp = False Then
             Smi3DOrientationGetPosition(position)
 

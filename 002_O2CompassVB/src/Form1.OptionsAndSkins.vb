@@ -303,7 +303,7 @@ Partial Public Class Form1
         ' '' Set compass Img 
         Dim CompImg As New Bitmap(CurrentFolder & "/Compass/" & CompassDir & "/" & imgName & ".jpg")
         ' For example, a heading of 90 gives (360 - 90) \ 2 = 135, so "135.jpg" is loaded from the
-        ' skin folder, and 91 gives 134, as in Timer1_Tick.
+        ' skin folder, and 91 gives 134, as in CompassTimer_Tick.
         Compass.Image = CompImg
     End Sub
 
@@ -357,7 +357,7 @@ Partial Public Class Form1
     ''' unchecked before Options toggles, so the device can vibrate twice on a switch. Sliding with
     ''' -1 goes with checking a menu, and 1 goes with unchecking it.
     ''' </summary>
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsMenu.Click
+    Private Sub OptionsMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsMenu.Click
         ' The panel is brought to the front before it slides so it draws above the other pages.
         Page5.BringToFront()
         If SkinsMenu.Checked = True Then
@@ -379,7 +379,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' This mirrors the Options handler, with panels 5 and 6 swapped.
     ''' </summary>
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkinsMenu.Click
+    Private Sub SkinsMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkinsMenu.Click
         Page6.BringToFront()
         If OptionsMenu.Checked = True Then
             OptionsMenu.Checked = False
@@ -397,7 +397,7 @@ Partial Public Class Form1
         Vibrate()
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinimizeMenu.Click
+    Private Sub MinimizeMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinimizeMenu.Click
         MinimizeTimer.Enabled = True
     End Sub
 End Class
