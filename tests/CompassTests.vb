@@ -91,15 +91,15 @@ Public Class CompassTests
         Dim form As Object = StartCompass()
         Orientation(0, pitch:=10, roll:=-10)
         Raise(form, "LevelTimer_Tick")
-        Assert.Equal("10°", Member(form, "Label4").Text)
-        Assert.Equal("-10°", Member(form, "Label3").Text)
+        Assert.Equal("10°", Member(form, "PitchTXT").Text)
+        Assert.Equal("-10°", Member(form, "RollTXT").Text)
         Assert.Equal(416 + 20, Member(form, "BubbleVert").Top)
         Assert.Equal(250, Member(form, "BubbleHoriz").Left)
 
         ' Past 90 the pitch folds back: 100 stands where 80 does.
         Orientation(0, pitch:=100)
         Raise(form, "LevelTimer_Tick")
-        Assert.Equal("100°", Member(form, "Label4").Text)
+        Assert.Equal("100°", Member(form, "PitchTXT").Text)
         Assert.Equal(416 + 160, Member(form, "BubbleVert").Top)
         Assert.Equal(228, Member(form, "BubbleHoriz").Left)
     End Sub

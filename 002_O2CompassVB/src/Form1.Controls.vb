@@ -24,8 +24,8 @@ Partial Class Form1
     Friend WithEvents MetalDetectorTimer As System.Windows.Forms.Timer
     Friend WithEvents RecalibratePic As System.Windows.Forms.PictureBox
     Friend WithEvents Page4 As System.Windows.Forms.Panel
-    Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents PitchTXT As System.Windows.Forms.Label
+    Friend WithEvents RollTXT As System.Windows.Forms.Label
     Friend WithEvents Page5 As System.Windows.Forms.Panel
     Friend WithEvents DetectorBack As System.Windows.Forms.PictureBox
     Friend WithEvents SetWP_Button As System.Windows.Forms.PictureBox

@@ -31,8 +31,8 @@ Partial Public Class Form1
         Me.GPSTimer = New System.Windows.Forms.Timer
         Me.LevelTimer = New System.Windows.Forms.Timer
         Me.InputPanel1 = New Microsoft.WindowsCE.Forms.InputPanel(Me.components)
-        Me.Label4 = New System.Windows.Forms.Label
-        Me.Label3 = New System.Windows.Forms.Label
+        Me.PitchTXT = New System.Windows.Forms.Label
+        Me.RollTXT = New System.Windows.Forms.Label
         Me.Page2 = New System.Windows.Forms.Panel
         Me.LonSec = New System.Windows.Forms.TextBox
         Me.LonMin = New System.Windows.Forms.TextBox
@@ -143,25 +143,25 @@ Partial Public Class Form1
         '
         Me.GPSTimer.Interval = 500
         '
-        'Label4
+        'PitchTXT
         '
-        Me.Label4.BackColor = System.Drawing.Color.Black
-        Me.Label4.ForeColor = System.Drawing.Color.Silver
-        Me.Label4.Location = New System.Drawing.Point(175, 212)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(35, 18)
-        Me.Label4.Text = "0 °"
-        Me.Label4.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.PitchTXT.BackColor = System.Drawing.Color.Black
+        Me.PitchTXT.ForeColor = System.Drawing.Color.Silver
+        Me.PitchTXT.Location = New System.Drawing.Point(175, 212)
+        Me.PitchTXT.Name = "PitchTXT"
+        Me.PitchTXT.Size = New System.Drawing.Size(35, 18)
+        Me.PitchTXT.Text = "0 °"
+        Me.PitchTXT.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
-        'Label3
+        'RollTXT
         '
-        Me.Label3.BackColor = System.Drawing.Color.Black
-        Me.Label3.ForeColor = System.Drawing.Color.Silver
-        Me.Label3.Location = New System.Drawing.Point(103, 7)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(35, 18)
-        Me.Label3.Text = "0°"
-        Me.Label3.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.RollTXT.BackColor = System.Drawing.Color.Black
+        Me.RollTXT.ForeColor = System.Drawing.Color.Silver
+        Me.RollTXT.Location = New System.Drawing.Point(103, 7)
+        Me.RollTXT.Name = "RollTXT"
+        Me.RollTXT.Size = New System.Drawing.Size(35, 18)
+        Me.RollTXT.Text = "0°"
+        Me.RollTXT.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'Page2
         '
@@ -510,8 +510,8 @@ Partial Public Class Form1
         '
         'Page3
         '
-        Me.Page3.Controls.Add(Me.Label3)
-        Me.Page3.Controls.Add(Me.Label4)
+        Me.Page3.Controls.Add(Me.RollTXT)
+        Me.Page3.Controls.Add(Me.PitchTXT)
         Me.Page3.Controls.Add(Me.Vert2)
         Me.Page3.Controls.Add(Me.Horiz2)
         Me.Page3.Controls.Add(Me.Vert1)

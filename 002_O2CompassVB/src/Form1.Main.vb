@@ -818,8 +818,8 @@ Partial Public Class Form1
         If CloseApp = False Then
 
             Smi3DOrientationGetPosition(Position)
-            Label4.Text = Convert.ToString(Position.Pitch) & "°"
-            Label3.Text = Convert.ToString(Position.Roll) & "°"
+            PitchTXT.Text = Convert.ToString(Position.Pitch) & "°"
+            RollTXT.Text = Convert.ToString(Position.Roll) & "°"
 
             'Dont allow overflow
             If Position.Pitch > 90 Then Position.Pitch = 90 - (Position.Pitch - 90)
