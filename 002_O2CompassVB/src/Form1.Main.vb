@@ -16,10 +16,10 @@ Partial Public Class Form1
         ShakeProgress.Left = (Page1.Width / 2) - (ShakeProgress.Width / 2)
         ShakeProgress.Top = 430
         'Acceleration (Needle) direction accuracy check
-        Smi3DOrientationGetPosition(Position)
+        Smi3DOrientationGetPosition(position)
         ' An accuracy below 100 shows the calibration screen first; CompassTimer then stays off,
         ' and ShakeTimer runs instead. The menus stay disabled until the interface is shown.
-        If Position.Accuracy < 100 Then
+        If position.Accuracy < 100 Then
             'On first turn On also hide the interface
             ExitMenu.Text = "Skip"
             OptionsMenu.Enabled = False
@@ -817,18 +817,18 @@ Partial Public Class Form1
 
         If CloseApp = False Then
 
-            Smi3DOrientationGetPosition(Position)
-            PitchTXT.Text = Convert.ToString(Position.Pitch) & "°"
-            RollTXT.Text = Convert.ToString(Position.Roll) & "°"
+            Smi3DOrientationGetPosition(position)
+            PitchTXT.Text = Convert.ToString(position.Pitch) & "°"
+            RollTXT.Text = Convert.ToString(position.Roll) & "°"
 
             'Dont allow overflow
-            If Position.Pitch > 90 Then Position.Pitch = 90 - (Position.Pitch - 90)
-            If Position.Pitch < -90 Then Position.Pitch = -90 - (Position.Pitch + 90)
+            If position.Pitch > 90 Then position.Pitch = 90 - (position.Pitch - 90)
+            If position.Pitch < -90 Then position.Pitch = -90 - (position.Pitch + 90)
 
             'Position the vertical bubble
-            BubbleVert.Top = 416 + Position.Pitch * 2
+            BubbleVert.Top = 416 + position.Pitch * 2
             'Position of the horizontal bubble
-            BubbleHoriz.Left = (Page3.Width / 2) - (BubbleHoriz.Width / 2) - (Position.Roll * 2.2)
+            BubbleHoriz.Left = (Page3.Width / 2) - (BubbleHoriz.Width / 2) - (position.Roll * 2.2)
 
         Else
 
@@ -964,8 +964,8 @@ Partial Public Class Form1
         Else
 
             'Get top value
-            Smi3DOrientationGetPosition(Position)
-            DetectorStartValue = Position.Heading
+            Smi3DOrientationGetPosition(position)
+            DetectorStartValue = position.Heading
             LevelTimer.Enabled = False
             MetalDetectorTimer.Enabled = True
             Detector_Button.Image = New Bitmap(CurrentFolder & "/Images/Buttons/stopdetector_up.jpg")
