@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Public Class Form1
     Private Flash As Boolean = True
-    Const SW_MINIMIZED = 6 'WinMinimize constant
+    Const SW_MINIMIZE = 6 'WinMinimize constant
 
     Public Shared Sub Main()
         Application.Run(My.Forms.Form1)
@@ -38,7 +38,7 @@ Public Class Form1
     ''' Runs once, after Load, so the window has been shown before it is minimized.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ShowWindow(Me.Handle, SW_MINIMIZED)
+        ShowWindow(Me.Handle, SW_MINIMIZE)
         Timer1.Enabled = False
     End Sub
 

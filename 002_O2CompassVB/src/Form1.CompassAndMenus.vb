@@ -23,7 +23,7 @@ Partial Public Class Form1
     Public Function SetVibrate(ByVal stat As NotifyLedStatus) As Boolean
         Dim cLeds As Integer
         Dim ledCountInfo As New NotifyLedCountInfo()
-        If NLedGetDeviceInfo(0, ledCountInfo) = True Then
+        If NLedGetDeviceInfo(NLED_COUNT_INFO_ID, ledCountInfo) = True Then
             cLeds = ledCountInfo.cLeds
 
             Dim ledSettingsInfo As New NotifyLedSettingsInfo()
@@ -31,7 +31,7 @@ Partial Public Class Form1
             Dim i As Integer
             For i = 0 To cLeds - 1
                 ledSettingsInfo.LedNum = i
-                NLedSetDevice(2, ledSettingsInfo)
+                NLedSetDevice(NLED_SETTINGS_INFO_ID, ledSettingsInfo)
             Next
         Else
             Return False

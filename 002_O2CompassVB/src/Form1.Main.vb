@@ -105,8 +105,8 @@ Partial Public Class Form1
     'Hide to taskbar
     Private Sub MinimizeTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinimizeTimer.Tick
 
-        ' 6 is the Win32 SW_MINIMIZE command. The timer stops itself so this runs once.
-        ShowWindow(Me.Handle, 6)
+        ' The timer stops itself so this runs once.
+        ShowWindow(Me.Handle, SW_MINIMIZE)
         MinimizeTimer.Enabled = False
 
     End Sub
@@ -227,7 +227,7 @@ Partial Public Class Form1
 
             Call IdleTimerReset()
             'Keep the backlight on
-            SetDevicePower("BKL1:", 1, DevicePowerState.D0)
+            SetDevicePower("BKL1:", POWER_NAME, DevicePowerState.D0)
 
         Else
 

@@ -111,7 +111,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' 6 is the Win32 show command that minimizes the window when passed to ShowWindow.
     ''' </summary>
-    Const SW_MINIMIZED As Int32 = 6
+    Const SW_MINIMIZE As Int32 = 6
     ''' <summary>
     ''' Flag for SetDevicePower saying that pvDevice holds a device name.
     ''' </summary>
@@ -139,7 +139,7 @@ Partial Public Class Form1
     ''' </summary>
     Const MetersPerLon As Double = 111317.1
 
-    Const PI As Double = 3.1415926535897931
+    Const PI As Double = Math.PI
     ''' <summary>
     ''' Multiply degrees by RAD to get radians, about 0.0174533 per degree; 90 * RAD = PI / 2.
     ''' </summary>
