@@ -125,8 +125,7 @@ Partial Public Class Form1
         Else
 
             'Some initialization stuff
-            Assembly = System.Reflection.Assembly.GetExecutingAssembly.Location
-            CurrentFolder = System.IO.Path.GetDirectoryName(Assembly)
+            CurrentFolder = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
 
             'Acceleration direction
             ShakeInitialization()
@@ -732,9 +731,7 @@ Partial Public Class Form1
     Function deg2rad(ByVal Deg As Object) As Double
 
         ' Deg is Object and is multiplied late-bound; for example, 180 gives π.
-        Dim Output As Double = (Deg * PI) / 180
-
-        Return Output
+        Return (Deg * PI) / 180
 
     End Function
 
@@ -770,8 +767,7 @@ Partial Public Class Form1
         ' into 0..360: due east gives 90, due west gives -(-90) → 360 - 90 = 270.
         Dim angle As Double = Math.Atan2(Math.Sin(lon1_ - lon2_) * Math.Cos(lat2_), Math.Cos(lat1_) * _
         Math.Sin(lat2_) - Math.Sin(lat1_) * Math.Cos(lat2_) * Math.Cos(lon1_ - lon2_)) Mod (2 * Math.PI)
-        Dim result As Double = 0
-        result = angle / RAD
+        Dim result As Double = angle / RAD
 
         If result < 0 Then
 
@@ -784,7 +780,7 @@ Partial Public Class Form1
         End If
 
         ' Returned as text with two decimals; GPSTimer_Tick converts it back to Double.
-        Return (result).ToString("#0.00")
+        Return result.ToString("#0.00")
 
     End Function
 
@@ -818,8 +814,8 @@ Partial Public Class Form1
         If CloseApp = False Then
 
             Smi3DOrientationGetPosition(position)
-            PitchTXT.Text = Convert.ToString(position.Pitch) & "°"
-            RollTXT.Text = Convert.ToString(position.Roll) & "°"
+            PitchTXT.Text = position.Pitch & "°"
+            RollTXT.Text = position.Roll & "°"
 
             'Dont allow overflow
             If position.Pitch > 90 Then position.Pitch = 90 - (position.Pitch - 90)
@@ -912,23 +908,23 @@ Partial Public Class Form1
             CosL_Back += WP_X
             SinL_Back += WP_Y
 
-            WP_Needle(0).X = Convert.ToInt64(CosM_Back)
-            WP_Needle(0).Y = Convert.ToInt64(SinM_Back)
+            WP_Needle(0).X = CosM_Back
+            WP_Needle(0).Y = SinM_Back
 
-            WP_Needle(1).X = Convert.ToInt64(CosL)
-            WP_Needle(1).Y = Convert.ToInt64(SinL)
+            WP_Needle(1).X = CosL
+            WP_Needle(1).Y = SinL
 
-            WP_Needle(2).X = Convert.ToInt64(CosL_Back)
-            WP_Needle(2).Y = Convert.ToInt64(SinL_Back)
+            WP_Needle(2).X = CosL_Back
+            WP_Needle(2).Y = SinL_Back
 
-            WP_NeedleBack(0).X = Convert.ToInt64(CosS)
-            WP_NeedleBack(0).Y = Convert.ToInt64(SinS)
+            WP_NeedleBack(0).X = CosS
+            WP_NeedleBack(0).Y = SinS
 
-            WP_NeedleBack(1).X = Convert.ToInt64(CosL)
-            WP_NeedleBack(1).Y = Convert.ToInt64(SinL)
+            WP_NeedleBack(1).X = CosL
+            WP_NeedleBack(1).Y = SinL
 
-            WP_NeedleBack(2).X = Convert.ToInt64(CosL_Back)
-            WP_NeedleBack(2).Y = Convert.ToInt64(SinL_Back)
+            WP_NeedleBack(2).X = CosL_Back
+            WP_NeedleBack(2).Y = SinL_Back
 
             ' Red triangle toward the waypoint, blue triangle the opposite way. Both share the
             ' same base and are semi-transparent (alpha 0x78).

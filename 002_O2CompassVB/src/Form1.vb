@@ -80,7 +80,6 @@ Partial Public Class Form1
 
     Dim imgName As String
 
-    Dim Assembly As String
     Dim CurrentFolder As String
 
     Dim SkipBool As Boolean = False
