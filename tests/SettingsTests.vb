@@ -35,7 +35,7 @@ Public Class SettingsTests
         Dim uncheckedBox As Color = Pixel("Images/Unchecked.jpg")
         For Each unit In {("MILES", " miles"), ("NAUTICAL", " n-miles"), ("KM", " km")}
             Raise(form, unit.Item1 & "_Click")
-            Assert.Equal(unit.Item2, Member(form, "Unit2"))
+            Assert.Equal(unit.Item2, Member(form, "DistanceUnit"))
             For Each other As String In {"KM", "MILES", "NAUTICAL"}
                 Assert.Equal(other = unit.Item1, Member(form, other & "CHECK"))
                 Assert.Equal(If(other = unit.Item1, checkedBox, uncheckedBox), Pixel(Member(form, other).Image))

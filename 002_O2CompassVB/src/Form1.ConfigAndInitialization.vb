@@ -480,11 +480,11 @@ Partial Public Class Form1
         BubbleHoriz.Left = ((Page3.Width / 2) - (BubbleHoriz.Width / 2))
 
         ' Setting level background
-        Dim LevelDirector As DirectoryInfo
+        Dim LevelDir As DirectoryInfo
         Dim LevelDirList As FileInfo()
         Dim LevelFile As FileInfo
-        LevelDirector = New DirectoryInfo(CurrentFolder + "/Backgrounds/Level")
-        LevelDirList = LevelDirector.GetFiles("*.jpg")
+        LevelDir = New DirectoryInfo(CurrentFolder + "/Backgrounds/Level")
+        LevelDirList = LevelDir.GetFiles("*.jpg")
 
         For Each LevelFile In LevelDirList
             ' Same naming rule as the other backgrounds: the file name up to its first dot.

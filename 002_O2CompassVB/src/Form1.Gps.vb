@@ -9,8 +9,8 @@ Partial Public Class Form1
     Dim GPSDatas As LocationChangedEventArgs
     Private LatRef, LonRef As String
     Private WP As WayPoint
-    Dim Unit1 As Char = "K"c
-    Private Unit2 As String = " km"
+    Dim DistanceUnitCode As Char = "K"c
+    Private DistanceUnit As String = " km"
     Private SpeedUnit As String = " kmh"
     ''' <summary>
     ''' 1.852 km per knot; 10 knots times 1.852 gives 18.52 kmh.

@@ -424,8 +424,8 @@ Partial Public Class Form1
             'Fathom/m
             AltX = 0.54680663
 
-            Unit1 = "N"c
-            Unit2 = " n-miles"
+            DistanceUnitCode = "N"c
+            DistanceUnit = " n-miles"
 
         End If
 
@@ -438,8 +438,8 @@ Partial Public Class Form1
             AltUnit = " m"
             AltX = 1
 
-            Unit1 = "K"c
-            Unit2 = " km"
+            DistanceUnitCode = "K"c
+            DistanceUnit = " km"
 
         End If
 
@@ -452,8 +452,8 @@ Partial Public Class Form1
             AltUnit = " feet"
             AltX = 3.28084
 
-            Unit1 = "M"c
-            Unit2 = " miles"
+            DistanceUnitCode = "M"c
+            DistanceUnit = " miles"
 
         End If
 
@@ -524,7 +524,7 @@ Partial Public Class Form1
                 If WP.Latitude <> 0 And WP.Longitude <> 0 And GPSDatas.Position.Latitude <> 0 Then
 
                     'Distance to destination (multiplied to meet conditions if necessary)
-                    DTW.Text = "Destination: " & DistVincenty(GPSDatas.Position.Latitude, GPSDatas.Position.Longitude, WP.Latitude, WP.Longitude, Unit1).ToString("#0.000") & Unit2
+                    DTW.Text = "Destination: " & DistVincenty(GPSDatas.Position.Latitude, GPSDatas.Position.Longitude, WP.Latitude, WP.Longitude, DistanceUnitCode).ToString("#0.000") & DistanceUnit
                     'Get bearing
                     BearingValue = Convert.ToDouble(Bearing(GPSDatas.Position.Latitude, GPSDatas.Position.Longitude, WP.Latitude, WP.Longitude))
 
