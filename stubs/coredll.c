@@ -3,7 +3,8 @@
 #include <stdint.h>
 #include <stdio.h>
 
-/* NLED_COUNT_INFO and NLED_SETTINGS_INFO as the programs lay them out (Form1.OptionsAndSkins.vb). */
+/* NLED_COUNT_INFO and NLED_SETTINGS_INFO as the programs lay them out
+ * (Form1.OptionsAndSkins.vb). */
 typedef struct {
     int32_t cLeds;
 } NotifyLedCountInfo;
